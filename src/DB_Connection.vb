@@ -1,0 +1,7 @@
+Imports System.Data.SqlClient
+
+Public Class DB_Connection
+
+
+
+End Class
