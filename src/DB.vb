@@ -22,8 +22,8 @@ Public Class DB
             dadaten = New SqlDataAdapter(sql, sConnectionstring)
             dadaten.Fill(dsDaten, "Dokumenttypen")
             '-----------------------------------------------------------------------------------------------
-        Catch
-
+        Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 

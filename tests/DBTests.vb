@@ -19,6 +19,9 @@ Public Class DBTests
         Dim db = NeueDB()
         db.Get_Dokumenttypen()
         Assert.Equal({"Brief", "Offerte", "Rechnung", "Vertrag"}, Spalte(db.dsDaten.Tables("Dokumenttypen"), "bezeichnung"))
+        ' Fehler werden gemeldet: ohne Display wirft MsgBox.
+        Dim ohneTabelle = NeueDB("DROP TABLE dokumenttyp")
+        Assert.ThrowsAny(Of Exception)(Sub() ohneTabelle.Get_Dokumenttypen())
     End Sub
 
     <Fact>
