@@ -66,11 +66,10 @@ Public Class DB
 
     Public Sub Update_Daten1()
 
-        Dim table As New DataTable
-        table = dsdatenblacklist.Tables(0).Copy
+        Dim table As DataTable = dsdatenblacklist.Tables(0).Copy
         Get_Blacklist(1)
         dsdatenblacklist.Tables.Clear()
-        dsdatenblacklist.Tables.Add(table.Copy)
+        dsdatenblacklist.Tables.Add(table)
 
         Try
             Dim dabuilderblacklist As New SqlCommandBuilder(dadatenblacklist)
